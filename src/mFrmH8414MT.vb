@@ -562,7 +562,9 @@ Public Class mFrmH8414MT
             ' prefix "img\", code 120 and number "A-10", this gives "img\120\A-10.jpg". The prefix
             ' must therefore end with its own separator. A missing file shows the designer's
             ' ErrorImage.
-            PictureBox1.ImageLocation = String.Format("{0}{1}\{2}.jpg", gstrImageUrl, dgvDISP.CurrentRow.Cells(gstrSwitchMakerSiire).Value, dgvDISP.CurrentRow.Cells("HINBAN").Value)
+            Dim strImage As String = String.Format("{0}{1}\{2}.jpg", gstrImageUrl, dgvDISP.CurrentRow.Cells(gstrSwitchMakerSiire).Value, dgvDISP.CurrentRow.Cells("HINBAN").Value)
+            ' Mono's grid reports one row change twice, and its PictureBox fails a second load while one runs.
+            If strImage <> PictureBox1.ImageLocation OrElse PictureBox1.Image Is Nothing Then PictureBox1.ImageLocation = strImage
         End If
     End Sub
 
@@ -688,19 +690,19 @@ Public Class mFrmH8414MT
     '-------------------------------------------------------------------------------
     'main 売上データー処理 通常(基本処理)
     '-------------------------------------------------------------------------------
-    Private Sub subgdtbSyohn_To_gdtbMain(ByVal RowS As DataRow)
+    Private Sub subgdtbSyohn_To_gdtbMain(ByVal RowSyohn As DataRow)
 
-        Dim intMaker As Integer = RowS(gstrSwitchMakerSiire)
-        Dim strHinban As String = RowS("HINBAN")
+        Dim intMaker As Integer = RowSyohn(gstrSwitchMakerSiire)
+        Dim strHinban As String = RowSyohn("HINBAN")
         Dim intColor, intSize As Integer
-        intColor = RowS("COLONO")
-        intSize = RowS("SIZENO")
+        intColor = RowSyohn("COLONO")
+        intSize = RowSyohn("SIZENO")
         Dim strColor As String
-        strColor = RowS("COLOR")
+        strColor = RowSyohn("COLOR")
         Dim strSsize, strNColor, strNsize As String
-        strSsize = RowS("SSIZE")
-        strNColor = RowS("NCOLOR")
-        strNsize = RowS("NSSIZE")
+        strSsize = RowSyohn("SSIZE")
+        strNColor = RowSyohn("NCOLOR")
+        strNsize = RowSyohn("NSSIZE")
 
         Dim keys() As Object
         ReDim keys(5)
@@ -764,13 +766,13 @@ Public Class mFrmH8414MT
                 ' ZAIKO is stock on the first-week date plus the purchases over the ten weeks,
                 ' summed over every product code that shares this key. ZAN starts equal to it, and
                 ' sales are subtracted later.
-                Rows("ZAIKO") = CDec(Rows("ZAIKO")) + CDec(RowS("SKOSU")) + CDec(RowS("ZKOSU"))
+                Rows("ZAIKO") = CDec(Rows("ZAIKO")) + CDec(RowSyohn("SKOSU")) + CDec(RowSyohn("ZKOSU"))
                 Rows("ZAN") = CDec(Rows("ZAIKO"))
 
                 .Rows.Add(Rows)
             End With
         Else
-            Rows("ZAIKO") = CDec(Rows("ZAIKO")) + CDec(RowS("SKOSU")) + CDec(RowS("ZKOSU"))
+            Rows("ZAIKO") = CDec(Rows("ZAIKO")) + CDec(RowSyohn("SKOSU")) + CDec(RowSyohn("ZKOSU"))
             Rows("ZAN") = CDec(Rows("ZAIKO"))
         End If
 
@@ -779,24 +781,24 @@ Public Class mFrmH8414MT
     ''' Only the first product code that reaches a key sets BUMON, SIIRE, MAKER, UKIN and TEIKA.
     ''' Later codes with the same key leave these values unchanged.
     ''' </summary>
-    Private Sub subgdtbSyohn_To_gdtbDisp(ByVal RowS As DataRow)
-        Dim intMaker As Integer = RowS(gstrSwitchMakerSiire)
+    Private Sub subgdtbSyohn_To_gdtbDisp(ByVal RowSyohn As DataRow)
+        Dim intMaker As Integer = RowSyohn(gstrSwitchMakerSiire)
         Dim intSire As Integer
         Dim intMakerCd As Integer
-        Dim strHinban As String = RowS("HINBAN")
+        Dim strHinban As String = RowSyohn("HINBAN")
         Dim intColor, intSize As Integer
-        intColor = RowS("COLONO")
-        intSize = RowS("SIZENO")
+        intColor = RowSyohn("COLONO")
+        intSize = RowSyohn("SIZENO")
         Dim strColor As String
-        strColor = RowS("COLOR")
+        strColor = RowSyohn("COLOR")
         Dim strSsize, strNColor, strNsize As String
-        strSsize = RowS("SSIZE")
-        strNColor = RowS("NCOLOR")
-        strNsize = RowS("NSSIZE")
+        strSsize = RowSyohn("SSIZE")
+        strNColor = RowSyohn("NCOLOR")
+        strNsize = RowSyohn("NSSIZE")
         Dim intUkin As Integer
-        intUkin = CInt(RowS("BUMON"))
-        intSire = CInt(RowS("SIIRE"))
-        intMakerCd = CInt(RowS("MAKER"))
+        intUkin = CInt(RowSyohn("BUMON"))
+        intSire = CInt(RowSyohn("SIIRE"))
+        intMakerCd = CInt(RowSyohn("MAKER"))
         Dim keys() As Object
         ReDim keys(5)
         If gblnColorType = False Then
@@ -851,8 +853,8 @@ Public Class mFrmH8414MT
                 Rows("BUMON") = intUkin
                 Rows("SIIRE") = intSire
                 Rows("MAKER") = intMakerCd
-                Rows("UKIN") = CDec(RowS("UKIN"))
-                Rows("TEIKA") = CInt(RowS("TEIKA"))
+                Rows("UKIN") = CDec(RowSyohn("UKIN"))
+                Rows("TEIKA") = CInt(RowSyohn("TEIKA"))
 
                 .Rows.Add(Rows)
             End With

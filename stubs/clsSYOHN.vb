@@ -1,0 +1,12 @@
+' Stand-in for the maker's library clsSYOHN (products), which can't be had. The program only hands it
+' the connection and the common object.
+Imports Oracle.DataAccess.Client
+
+Namespace clsSYOHN
+
+    Public Class mclsSYOHN
+        Public Property mcnnMate As OracleConnection
+        Public mobjcommDB As clsCommDB.mclsCommDB
+    End Class
+
+End Namespace
