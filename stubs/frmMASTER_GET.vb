@@ -1,7 +1,7 @@
 ' Stand-in for the maker's search dialog frmMASTER_GET, which can't be had: the list of the company
 ' mintInKaisya's suppliers (mintInMaster 8, table SIIRE) or makers (9, table MAKER), by code, narrowed
 ' by the conditions whose flag is set (column mstrInCondN_Name from mlngInCondN_From to _To).
-' Choosing one (決定, Enter or a double-click) sets mblnOutFlag, mlngOutCD and mstrOutNM; cancel
+' Choosing one (決定 or a double-click) sets mblnOutFlag, mlngOutCD and mstrOutNM; cancel
 ' (取消, Esc or closing) leaves mblnOutFlag False.
 Imports Oracle.DataAccess.Client
 
