@@ -135,5 +135,6 @@ Public MustInherit Class FormTest
             frm.Close()
             frm.Dispose()
         End If
+        If strDB IsNot Nothing Then Directory.Delete(Path.GetDirectoryName(strDB), True)
     End Sub
 End Class

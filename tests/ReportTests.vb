@@ -40,6 +40,15 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub F11_CountsTheWeeksFromTheSettingsWeekStart()
+        Start(C_SALES, int週開始:=2)
+        SetInputs()
+        Answering(Sub() Press(Keys.F11))
+        Assert.Equal({"10", "60", "4"}, {Cell(0, "ZAIKO"), Cell(0, "消化率"), Cell(0, "ZAN")}.Select(Function(o) CStr(o)))
+        Assert.Equal(New String("2"c, 30) & New String("4"c, 30) & New String(" "c, 40), Cell(0, "Data"))
+    End Sub
+
+    <Fact>
     Public Sub F11_ColourAndSizeUnticked_GivesOneRowPerProductNumber()
         Report(blnColor:=False)
         Assert.Equal(2, frm.dgvDISP.Rows.Count)
