@@ -36,8 +36,8 @@ Namespace Oracle.DataAccess.Client
         End Sub
     End Class
 
+    ''' <summary>The type only: the program declares one but never begins a transaction.</summary>
     Public NotInheritable Class OracleTransaction
-        Friend Inner As SqliteTransaction
     End Class
 
     Public NotInheritable Class OracleCommand
@@ -58,7 +58,6 @@ Namespace Oracle.DataAccess.Client
 
         Private Function FncPrepare() As SqliteCommand
             mcmd.Connection = Connection.Inner
-            mcmd.Transaction = If(Transaction Is Nothing, Nothing, Transaction.Inner)
             mcmd.CommandType = CommandType
             mcmd.CommandText = FncSQLite(CommandText)
             Return mcmd
