@@ -1113,6 +1113,9 @@ Public Class mFrmH8414MT
                                 txtDate.Enabled = False
                                 chkColor.Enabled = False
                                 btn部門選択.Enabled = False
+                                ' Mono leaves the focus on the control just disabled and drops the keys
+                                ' typed after; .NET moves it on to the grid.
+                                dgvDISP.Focus()
                             Else
                                 FncDate_Get_Main = False
                             End If

@@ -1,12 +1,14 @@
 ' Stand-in for the maker's calendar dialog FrmMCalendar, which can't be had: a month calendar
 ' (mclMCalender1) at the caller's Location. Picking a day sets mblnOutFlag and mdtmOutDate and closes
-' it; Esc or closing leaves mblnOutFlag False.
+' it; Esc or closing leaves mblnOutFlag False. Its font is 11 pt: Mono's MonthCalendar draws no days
+' at the default 8.25 pt (nor up to 10 pt); the dialog fits the calendar's size at that font.
 Namespace FrmMCalendar
 
     Public Class mFrmMCalendar
         Inherits Form
 
-        Public mclMCalender1 As New MonthCalendar With {.MaxSelectionCount = 1, .Location = New Point(0, 0)}
+        Public mclMCalender1 As New MonthCalendar With {.MaxSelectionCount = 1, .Location = New Point(0, 0),
+                                                        .Font = New Font(DefaultFont.FontFamily, 11)}
         Public mblnOutFlag As Boolean
         Public mdtmOutDate As Date
 

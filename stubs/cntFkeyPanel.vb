@@ -2,8 +2,8 @@
 ' key 1 to 24 (F1 to F12, then the shifted keys), a message line and a progress bar.
 ' cntsubFP_Disp(1) shows the keys that have a name (enabled when mcntFPintF_FUNC), (5) the message
 ' mcntFPstrMsg, (6) the progress bar, maximum mcntFPintPbar(0) (hidden when 0) and value (1).
-' cntFkey_Down_Chk(n), which a click on a key's button calls too, raises cntFkey_Down(n) when key n
-' is enabled.
+' cntFkey_Down_Chk(n) raises cntFkey_Down(n) when key n is enabled; a key typed with Shift held is
+' key n + 12 (Shift+F1 is 13, Shift+F5 is 17). A click on a key's button raises its own key.
 Namespace cntFkeyPanel
 
     Public Class cntFkeyPanel
@@ -27,7 +27,7 @@ Namespace cntFkeyPanel
                 Dim intKey As Integer = n
                 mbtnKey(n) = New Button With {.Name = "btnF" & n, .Size = New Size(82, 30), .Visible = False,
                                               .Location = New Point(8 + ((n - 1) Mod 12) * 83, 2 + ((n - 1) \ 12) * 33)}
-                AddHandler mbtnKey(n).Click, Sub() cntFkey_Down_Chk(intKey)
+                AddHandler mbtnKey(n).Click, Sub() subKey_Down(intKey)
                 Controls.Add(mbtnKey(n))
             Next
             Controls.AddRange({mlblMsg, mpgbBar})
@@ -57,6 +57,11 @@ Namespace cntFkeyPanel
         End Sub
 
         Public Sub cntFkey_Down_Chk(intNo As Integer)
+            If intNo <= 12 AndAlso (ModifierKeys And Keys.Shift) = Keys.Shift Then intNo += 12
+            subKey_Down(intNo)
+        End Sub
+
+        Private Sub subKey_Down(intNo As Integer)
             If intNo >= 1 AndAlso intNo <= 24 AndAlso mcntFPintF_FUNC(intNo) Then RaiseEvent cntFkey_Down(intNo)
         End Sub
     End Class

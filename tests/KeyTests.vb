@@ -39,6 +39,7 @@ Public Class KeyTests
         SetInputs()
         Answering(Sub() Ctl(Of Button)("btnF11").PerformClick())
         Assert.Equal(3, frm.dgvDISP.Rows.Count)
+        Assert.Same(frm.dgvDISP, frm.ActiveControl)
 
         Execute("DELETE FROM SITZM")
         Assert.Empty(Answering(Sub() Press(Keys.F11)))
