@@ -394,7 +394,7 @@ Public Class mFrmH8414MT
 
     End Sub
     Private Sub txtMaker_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMaker.LostFocus
-        lblMakerNM.Text = FncMakerNM_Get(CInt(txtMaker.Text))
+        lblMakerNM.Text = FncMakerNM_Get(Val(txtMaker.Text))
 
     End Sub
     Private Function FncMakerNM_Get(ByVal intMaker As Integer) As String
@@ -961,7 +961,9 @@ Public Class mFrmH8414MT
     Private Function FncDate_Get_Main() As Boolean
         FncDate_Get_Main = True
 
-        Dim intDate As Integer = CInt(Replace(txtDate.Text, "/", ""))
+        Dim intDate As Integer = Val(Replace(txtDate.Text, "/", ""))
+        ' A first-week date that is no date stops the fetch, and the caller says so.
+        If Not IsDate(Format(intDate, "0000/00/00")) Then Return False
 
         CntFP.mcntFPstrMsg = "データー取得中です。"
         CntFP.mcntFPintPbar(0) = 10
@@ -1166,6 +1168,7 @@ Public Class mFrmH8414MT
             ' row is written per product code. i2 always equals i, so gintMax ends as the number
             ' of products.
             If .FncTanakan_Delete = False Then
+                FncTANAKAN_Sub_Set = False
                 Exit Function
             End If
             ReDim .mintKAISYA(0 To c - 1)
@@ -1197,6 +1200,7 @@ Public Class mFrmH8414MT
             .gintMax = i2 + 1
             If .FncTanakan_Insert配列 Then
             Else
+                FncTANAKAN_Sub_Set = False
                 Exit Function
             End If
         End With
@@ -1572,9 +1576,9 @@ Public Class mFrmH8414MT
         Dim strSQL As String
 
 
-        Dim intSDate As Integer = CInt(Replace(txtDateS.Text, "/", ""))
-        Dim intEDate As Integer = CInt(Replace(txtDateE.Text, "/", ""))
-        Dim intSIIRE As Integer = CInt(txtMaker.Text)
+        Dim intSDate As Integer = Val(Replace(txtDateS.Text, "/", ""))
+        Dim intEDate As Integer = Val(Replace(txtDateE.Text, "/", ""))
+        Dim intSIIRE As Integer = Val(txtMaker.Text)
 
         strSQL = ""
 
@@ -1750,8 +1754,11 @@ Public Class mFrmH8414MT
                         strName = strName & .mudtBUMON_SET(i).strBNM.Trim & ","
                     End If
                 Next
-                gblnBumonWhere = True
+                gblnBumonWhere = intBum > 0
                 lblBumonNM.Text = strName
+                If gblnBumonWhere = False Then
+                    lblBumonNM.Text = "全選択"
+                End If
             End If
         End With
 
@@ -1789,16 +1796,16 @@ Public Class mFrmH8414MT
                     txtBox = txtDateS
                     ' Text that is not a valid date opens the calendar at the start-up date
                     ' gintSTART_Date.
-                    If IsDate(Format(CInt(Replace(txtDateS.Text, "/", "")), "0000/00/00")) Then
-                        .mclMCalender1.SelectionEnd = CDate(Format(CInt(Replace(txtDateS.Text, "/", "")), "0000/00/00"))
+                    If IsDate(Format(Val(Replace(txtDateS.Text, "/", "")), "0000/00/00")) Then
+                        .mclMCalender1.SelectionEnd = CDate(Format(Val(Replace(txtDateS.Text, "/", "")), "0000/00/00"))
                     Else
                         .mclMCalender1.SelectionEnd = CDate(Format(Int(gintSTART_Date), "0000/00/00"))
                     End If
                     .Text = "年月日選択"
                 Case 2
                     txtBox = txtDateE
-                    If IsDate(Format(CInt(Replace(txtDateE.Text, "/", "")), "0000/00/00")) Then
-                        .mclMCalender1.SelectionEnd = CDate(Format(CInt(Replace(txtDateE.Text, "/", "")), "0000/00/00"))
+                    If IsDate(Format(Val(Replace(txtDateE.Text, "/", "")), "0000/00/00")) Then
+                        .mclMCalender1.SelectionEnd = CDate(Format(Val(Replace(txtDateE.Text, "/", "")), "0000/00/00"))
                     Else
                         .mclMCalender1.SelectionEnd = CDate(Format(Int(gintSTART_Date), "0000/00/00"))
                     End If
@@ -1806,8 +1813,8 @@ Public Class mFrmH8414MT
                     .Text = "年月日選択"
                 Case 3
                     txtBox = txtDate
-                    If IsDate(Format(CInt(Replace(txtDate.Text, "/", "")), "0000/00/00")) Then
-                        .mclMCalender1.SelectionEnd = CDate(Format(CInt(Replace(txtDate.Text, "/", "")), "0000/00/00"))
+                    If IsDate(Format(Val(Replace(txtDate.Text, "/", "")), "0000/00/00")) Then
+                        .mclMCalender1.SelectionEnd = CDate(Format(Val(Replace(txtDate.Text, "/", "")), "0000/00/00"))
                     Else
                         .mclMCalender1.SelectionEnd = CDate(Format(Int(gintSTART_Date), "0000/00/00"))
                     End If
@@ -1854,11 +1861,11 @@ Public Class mFrmH8414MT
 
             Case 2
                 txtDateE.Text = Format(dtmOutdate, "yyyy/MM/dd")
-                SelectNextControl(txtDateS, True, True, True, True)
+                SelectNextControl(txtDateE, True, True, True, True)
 
             Case 3
                 txtDate.Text = Format(dtmOutdate, "yyyy/MM/dd")
-                SelectNextControl(txtDateS, True, True, True, True)
+                SelectNextControl(txtDate, True, True, True, True)
         End Select
 
     End Sub

@@ -30,5 +30,14 @@ Public Class DateTests
         Answering(Sub() Raise(txtDate, "OnDoubleClick", EventArgs.Empty))
         Assert.Equal("2026/11/01", txtDate.Text)
         Assert.Same(txtDate, frm.ActiveControl)
+
+        txtDate.Text = "abc"
+        Dim dtmAt As Date
+        Answering(Sub() Raise(txtDate, "OnDoubleClick", EventArgs.Empty),
+                  Sub(dlg)
+                      dtmAt = dlg.Controls.OfType(Of MonthCalendar)().First().SelectionEnd
+                      dlg.Close()
+                  End Sub)
+        Assert.Equal(Today, dtmAt)
     End Sub
 End Class

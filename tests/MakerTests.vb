@@ -13,6 +13,7 @@ Public Class MakerTests
                                                   End Function
         Assert.Equal("サンプル衣料", fncLeave("101"))
         Assert.Equal("", fncLeave("555"))
+        Assert.Equal("", fncLeave("abc"))
         Assert.Equal("全メーカー", fncLeave("999999"))
     End Sub
 

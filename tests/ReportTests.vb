@@ -71,6 +71,8 @@ Public Class ReportTests
         Start(C_SALES)
         SetInputs("555")
         Assert.Equal({"データーはありませんでした。"}, Answering(Sub() Press(Keys.F11)))
+        SetInputs("abc")
+        Assert.Equal({"データーはありませんでした。"}, Answering(Sub() Press(Keys.F11)))
         Assert.True(Ctl(Of TextBox)("txtMaker").Enabled)
         Assert.True(Ctl(Of Button)("btnF11").Enabled)
         Assert.False(frm.dgvDISP.Visible)
@@ -78,10 +80,18 @@ Public Class ReportTests
 
     <Fact>
     Public Sub F11_FailingStep_SaysTheFetchStopped()
-        Start(C_SALES)
-        Execute("DROP TABLE URIAGE")
+        Start(C_SALES & "INSERT INTO TANAKAN VALUES (1, 1, 1, 0, 0, 99, 1, 0);")
         SetInputs()
+        Ctl(Of TextBox)("txtDate").Text = "0"
         Assert.Equal({"データー取得を中止しました。"}, Answering(Sub() Press(Keys.F11)))
+        SetInputs()
+        ' The old work rows can't be deleted, the new ones can't be written, the sales can't be read.
+        For Each strSQL As String In {"CREATE TRIGGER T BEFORE DELETE ON TANAKAN BEGIN SELECT RAISE(ABORT, 'x'); END",
+                                      "DROP TRIGGER T; CREATE TRIGGER T BEFORE INSERT ON TANAKAN BEGIN SELECT RAISE(ABORT, 'x'); END",
+                                      "DROP TRIGGER T; DROP TABLE URIAGE"}
+            Execute(strSQL)
+            Assert.Equal({"データー取得を中止しました。"}, Answering(Sub() Press(Keys.F11)))
+        Next
         Assert.True(Ctl(Of TextBox)("txtMaker").Enabled)
         Assert.False(Ctl(Of Button)("btnF8").Enabled)
     End Sub
