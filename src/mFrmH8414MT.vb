@@ -96,7 +96,7 @@ Public Class mFrmH8414MT
         gintIni端末 = gobjCommDB.Xml初期設定.Xml端末
         gstrIni端末名称 = gobjCommDB.Xml初期設定.Xml端末名称
         glngIni担当者 = gobjCommDB.Xml初期設定.Xml担当者
-        gintInt複数起動 = gobjCommDB.Xml初期設定.Xml複数起動
+        gintIni複数起動 = gobjCommDB.Xml初期設定.Xml複数起動
         gstrIniオラクル = gobjCommDB.Xml初期設定.Xmlオラクル
         gstrIniCSV_READ_PATH = gobjCommDB.Xml初期設定.XmlCSV_READ_PATH
         gstrIniCSV_READ_PATHLast = gobjCommDB.Xml初期設定.XmlCSV_READ_PATHLast
@@ -316,7 +316,7 @@ Public Class mFrmH8414MT
     Private Sub subCommand_処理()
 
     End Sub
-    Private Sub dgvDisp_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub mFrmH8414MT_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         'ファンクションキー処理
         If e.KeyCode >= System.Windows.Forms.Keys.F1 And e.KeyCode <= System.Windows.Forms.Keys.F24 Then
             ' Keys.F1 is 112, so subtracting 111 turns F1 to F24 into 1 to 24, the index CntFP
@@ -346,10 +346,10 @@ Public Class mFrmH8414MT
         Dim drvSEL As DataGridViewRow = dgvDISP.CurrentRow
         If drvSEL Is Nothing Then Exit Sub
 
-        Dim thisProcessName As String = Application.StartupPath & "\H8221MT.exe"
+        Dim strExePath As String = Application.StartupPath & "\H8221MT.exe"
 
         ' When H8221MT.exe is not in the start-up folder, F8 does nothing.
-        If My.Computer.FileSystem.FileExists(thisProcessName) Then
+        If My.Computer.FileSystem.FileExists(strExePath) Then
             ' This passes the maker or supplier code, depending on gstrSwitchMakerSiire, even
             ' though the argument is named -maker. A blank product number is left out.
             Dim intInMaker As Integer = drvSEL.Cells(gstrSwitchMakerSiire).Value
@@ -362,14 +362,14 @@ Public Class mFrmH8414MT
             End If
 
             Dim myProcess = New System.Diagnostics.Process()
-            myProcess.StartInfo.FileName = thisProcessName
+            myProcess.StartInfo.FileName = strExePath
             myProcess.StartInfo.Arguments = strPRM
             myProcess.EnableRaisingEvents = True
 
-            Dim thisTrigger As Action(Of Boolean) = Sub(flg As Boolean)
-                                                        Me.Enabled = flg
-                                                        If flg Then Me.Activate()
-                                                    End Sub
+            Dim subFormEnable As Action(Of Boolean) = Sub(flg As Boolean)
+                                                          Me.Enabled = flg
+                                                          If flg Then Me.Activate()
+                                                      End Sub
             Dim processResult As Boolean = False
             Try
                 processResult = myProcess.Start()
@@ -382,11 +382,11 @@ Public Class mFrmH8414MT
             ' thread, so re-enabling is marshalled back with Invoke. Exited is raised only because
             ' EnableRaisingEvents was set.
             If processResult Then
-                thisTrigger(False)
+                subFormEnable(False)
                 'プロセスの終了を待つ
                 AddHandler myProcess.Exited,
                     Sub(senderB As Object, eB As EventArgs)
-                        Me.Invoke(Sub() thisTrigger(True))
+                        Me.Invoke(Sub() subFormEnable(True))
                     End Sub
             End If
 
@@ -795,8 +795,8 @@ Public Class mFrmH8414MT
         strSsize = RowSyohn("SSIZE")
         strNColor = RowSyohn("NCOLOR")
         strNsize = RowSyohn("NSSIZE")
-        Dim intUkin As Integer
-        intUkin = CInt(RowSyohn("BUMON"))
+        Dim intBumon As Integer
+        intBumon = CInt(RowSyohn("BUMON"))
         intSire = CInt(RowSyohn("SIIRE"))
         intMakerCd = CInt(RowSyohn("MAKER"))
         Dim keys() As Object
@@ -850,7 +850,7 @@ Public Class mFrmH8414MT
                         Rows("NSSIZE") = strSsize
                     End If
                 End If
-                Rows("BUMON") = intUkin
+                Rows("BUMON") = intBumon
                 Rows("SIIRE") = intSire
                 Rows("MAKER") = intMakerCd
                 Rows("UKIN") = CDec(RowSyohn("UKIN"))
@@ -1069,12 +1069,12 @@ Public Class mFrmH8414MT
                                 ' grid lists them by code, product number, colour and size. The
                                 ' clone carries the same schema and primary key, and gdtbDisp now
                                 ' refers to it.
-                                Dim dgvView As DataView = gdtbDisp.DefaultView
+                                Dim dvwDisp As DataView = gdtbDisp.DefaultView
                                 Dim dtb As DataTable = gdtbDisp.Clone
 
-                                dgvView.Sort = " KEY , HINBAN , COLONO , COLOR , SIZENO , SSIZE "
+                                dvwDisp.Sort = " KEY , HINBAN , COLONO , COLOR , SIZENO , SSIZE "
 
-                                For Each drvNo As DataRowView In dgvView
+                                For Each drvNo As DataRowView In dvwDisp
                                     dtb.ImportRow(drvNo.Row)
                                 Next
                                 gdtbDisp.Clear()
@@ -1207,16 +1207,16 @@ Public Class mFrmH8414MT
     End Function
 
     Private Sub subdgvDisp_Data_BackColor()
-        Dim intNo As Integer
+        Dim intSyouka As Integer
         Dim intI As Integer
 
         ' This walks the grid by the index of the table row. It relies on the grid holding the
         ' same rows in the same order as gdtbDisp, with no sort applied to the grid.
         For intI = 0 To gdtbDisp.Rows.Count - 1
-            intNo = dgvDISP.Rows(intI).Cells("消化率").Value
+            intSyouka = dgvDISP.Rows(intI).Cells("消化率").Value
             ' Colour bands by sell-through: under 20, 20-39, 40-59, 60-79, and 80 or more.
             ' Negative values fall into the first band.
-            Select Case intNo
+            Select Case intSyouka
                 Case Is < 20
                     dgvDISP.Rows(intI).Cells("DATA").Style.BackColor = Color.White
                 Case 20 To 39
@@ -1277,12 +1277,12 @@ Public Class mFrmH8414MT
     Private Sub SubSyohn_Siire_Syori(ByVal Row As DataRow)
 
         Dim lngSyohn As Long
-        Dim decZKOSU As Decimal
+        Dim decSKOSU As Decimal
         With Row
             '商品コード
             lngSyohn = CLng(.Item("GSYOHN"))
-            '自在庫
-            decZKOSU = CDec(.Item("SIRALL_KOSU"))
+            '仕入数
+            decSKOSU = CDec(.Item("SIRALL_KOSU"))
 
             Dim Keys(0) As Object
             Dim Rows As DataRow
@@ -1292,7 +1292,7 @@ Public Class mFrmH8414MT
             Else
                 ' Purchase totals add into SKOSU here. Stock totals add into ZKOSU in
                 ' SubSyohn_Zaiko_Syori. Both are summed into ZAIKO later.
-                Rows("SKOSU") = CDec(Rows("SKOSU")) + decZKOSU
+                Rows("SKOSU") = CDec(Rows("SKOSU")) + decSKOSU
             End If
         End With
     End Sub
@@ -1359,11 +1359,11 @@ Public Class mFrmH8414MT
     Private Sub subMain_Uriage_Syori(ByVal Row As DataRow)
 
         Dim lngSyohn As Long
-        Dim decZKOSU As Decimal
+        Dim decKOSU As Decimal
         Dim dtmSDate, dtmEDate As Date
         Dim intUDate As Integer
         Dim intDateSA As Integer
-        Dim intSIIRE As Integer
+        Dim intMaker As Integer
 
         Dim intKey_Color, intKey_size As Integer
         Dim strKey_Color, strKey_size As String
@@ -1373,8 +1373,8 @@ Public Class mFrmH8414MT
             lngSyohn = CLng(.Item("GSYOHN"))
             '売上日付
             intUDate = CInt(.Item("GDATE"))
-            '自在庫
-            decZKOSU = CDec(.Item("URIALL_KOSU"))
+            '売上数
+            decKOSU = CDec(.Item("URIALL_KOSU"))
 
             Dim Keys(0) As Object
             Dim Keys_M(5) As Object
@@ -1392,7 +1392,7 @@ Public Class mFrmH8414MT
                 dtmSDate = CDate(Format(gintSDate, "0000/00/00"))
                 dtmEDate = CDate(Format(intUDate, "0000/00/00"))
                 intDateSA = dtmEDate.Subtract(dtmSDate).Days
-                intSIIRE = CInt(Rows(gstrSwitchMakerSiire))
+                intMaker = CInt(Rows(gstrSwitchMakerSiire))
                 strKey_HINBAN = CStr(Rows("HINBAN"))
                 intKey_Color = CInt(Rows("COLONO"))
                 intKey_size = CInt(Rows("SIZENO"))
@@ -1402,14 +1402,14 @@ Public Class mFrmH8414MT
 
                 If gblnColorType = False Then
                     '無視
-                    Keys_M(0) = intSIIRE
+                    Keys_M(0) = intMaker
                     Keys_M(1) = strKey_HINBAN
                     Keys_M(2) = 0
                     Keys_M(3) = ""
                     Keys_M(4) = 0
                     Keys_M(5) = ""
                 Else
-                    Keys_M(0) = intSIIRE
+                    Keys_M(0) = intMaker
                     Keys_M(1) = strKey_HINBAN
                     If gintColor_Select = 0 Then
                         Keys_M(2) = intKey_Color
@@ -1428,7 +1428,7 @@ Public Class mFrmH8414MT
                 End If
                 Rows_M = gdtbMain.Rows.Find(Keys_M)
                 If Rows_M Is Nothing Then Exit Sub
-                SuBUriage_gdtbMain_Syori(Rows_M, intDateSA, decZKOSU)
+                SuBUriage_gdtbMain_Syori(Rows_M, intDateSA, decKOSU)
             End If
         End With
     End Sub
@@ -1547,19 +1547,19 @@ Public Class mFrmH8414MT
     Private Sub SubSyohn_Zaiko_Syori(ByVal Row As DataRow)
 
         Dim lngSyohn As Long
-        Dim decSKOSU As Decimal
+        Dim decZKOSU As Decimal
         With Row
             '商品コード
             lngSyohn = CLng(.Item("GSYOHN"))
             '自在庫
-            decSKOSU = CDec(.Item("TOT1_KOSU"))
+            decZKOSU = CDec(.Item("TOT1_KOSU"))
             Dim Keys(0) As Object
             Dim Rows As DataRow
             Keys(0) = lngSyohn
             Rows = gdtbSyohn.Rows.Find(Keys)
             If Rows Is Nothing Then
             Else
-                Rows("ZKOSU") = CDec(Rows("ZKOSU")) + decSKOSU
+                Rows("ZKOSU") = CDec(Rows("ZKOSU")) + decZKOSU
             End If
         End With
     End Sub
@@ -1578,7 +1578,7 @@ Public Class mFrmH8414MT
 
         Dim intSDate As Integer = Val(Replace(txtDateS.Text, "/", ""))
         Dim intEDate As Integer = Val(Replace(txtDateE.Text, "/", ""))
-        Dim intSIIRE As Integer = Val(txtMaker.Text)
+        Dim intMaker As Integer = Val(txtMaker.Text)
 
         strSQL = ""
 
@@ -1612,12 +1612,12 @@ Public Class mFrmH8414MT
         strSQL = strSQL + "   AND A.DELDATE  = 0"
         ' 999999 in the maker box means no maker or supplier filter. FncMakerNM_Get shows the
         ' "all" name for the same value.
-        If intSIIRE < 999999 Then
+        If intMaker < 999999 Then
 
             If gintSwitchMakerSiire = 1 Then
-                strSQL = strSQL + "   AND A.SIIRE = " & intSIIRE
+                strSQL = strSQL + "   AND A.SIIRE = " & intMaker
             Else
-                strSQL = strSQL + "   AND A.MAKER = " & intSIIRE
+                strSQL = strSQL + "   AND A.MAKER = " & intMaker
             End If
 
         End If
