@@ -431,7 +431,6 @@ Public Class mFrmH8414MT
 
     Private Sub subDate_Get()
         Dim intMaxDate As Integer = Format(Now, "yyyyMMdd")
-        Dim intTotal As Integer
 
         With gobj日付管理
             .mint期首 = gint期首
@@ -441,7 +440,6 @@ Public Class mFrmH8414MT
             .mintEndDate = intMaxDate
             .Fnc日付範囲取得()
             .Fnc年月範囲取得()
-            intTotal = .mintStart年日付
             ' Format "0000/00/00" puts slashes after the 4th and 6th digit of an eight-digit
             ' yyyyMMdd integer. The code reverses this by stripping the slashes before CInt.
             txtDateS.Text = Format(.mintStart月日付, "0000/00/00")   'yyyy/MM/dd
@@ -767,13 +765,13 @@ Public Class mFrmH8414MT
                 ' summed over every product code that shares this key. ZAN starts equal to it, and
                 ' sales are subtracted later.
                 Rows("ZAIKO") = CDec(Rows("ZAIKO")) + CDec(RowSyohn("SKOSU")) + CDec(RowSyohn("ZKOSU"))
-                Rows("ZAN") = CDec(Rows("ZAIKO"))
+                Rows("ZAN") = Rows("ZAIKO")
 
                 .Rows.Add(Rows)
             End With
         Else
             Rows("ZAIKO") = CDec(Rows("ZAIKO")) + CDec(RowSyohn("SKOSU")) + CDec(RowSyohn("ZKOSU"))
-            Rows("ZAN") = CDec(Rows("ZAIKO"))
+            Rows("ZAN") = Rows("ZAIKO")
         End If
 
     End Sub
@@ -853,7 +851,7 @@ Public Class mFrmH8414MT
                 Rows("BUMON") = intBumon
                 Rows("SIIRE") = intSire
                 Rows("MAKER") = intMakerCd
-                Rows("UKIN") = CDec(RowSyohn("UKIN"))
+                Rows("UKIN") = RowSyohn("UKIN")
                 Rows("TEIKA") = CInt(RowSyohn("TEIKA"))
 
                 .Rows.Add(Rows)
@@ -867,21 +865,20 @@ Public Class mFrmH8414MT
         ReDim Keys(5)
         For intNo = 0 To gdtbMain.Rows.Count - 1
             With gdtbMain.Rows(intNo)
-                Keys(0) = CInt(.Item("KEY"))
-                Keys(1) = CStr(.Item("HINBAN"))
-                Keys(2) = CInt(.Item("COLONO"))
-                Keys(3) = CStr(.Item("COLOR"))
-                Keys(4) = CInt(.Item("SIZENO"))
-                Keys(5) = CStr(.Item("SSIZE"))
+                Keys(0) = .Item("KEY")
+                Keys(1) = .Item("HINBAN")
+                Keys(2) = .Item("COLONO")
+                Keys(3) = .Item("COLOR")
+                Keys(4) = .Item("SIZENO")
+                Keys(5) = .Item("SSIZE")
                 ' gdtbMain and gdtbDisp are keyed the same way and filled from the same gdtbSyohn
-                ' rows, so every Main row should find its Disp row. Keys are cast to match the key
-                ' column types.
+                ' rows, so every Main row should find its Disp row.
                 Dim Rows As DataRow = gdtbDisp.Rows.Find(Keys)
                 If Rows Is Nothing Then
                 Else
-                    Rows("ZAIKO") = CDec(.Item("ZAIKO"))
+                    Rows("ZAIKO") = .Item("ZAIKO")
                     SuBUriage_Date_Set(gdtbMain.Rows(intNo), Rows)
-                    Rows("ZAN") = CDec(.Item("ZAN"))
+                    Rows("ZAN") = .Item("ZAN")
                 End If
             End With
         Next
@@ -1154,50 +1151,46 @@ Public Class mFrmH8414MT
     'WORK の作成
     '-------------------------------------------------------------------------------
     Private Function FncTANAKAN_Sub_Set() As Boolean
-        Dim i, i2 As Integer
+        Dim i As Integer
 
         FncTANAKAN_Sub_Set = True
 
-        Dim c As Integer = gdtbSyohn.Rows.Count
+        Dim intCnt As Integer = gdtbSyohn.Rows.Count
         Dim Rows As DataRow
         With gobjSyohn配列
             .gintKAISYA = gintIni会社
             .gintTENPO = gintIni店舗
             .gintTNMTNO = gintIni端末
             ' Earlier work rows for this company, store and terminal are deleted first, then one
-            ' row is written per product code. i2 always equals i, so gintMax ends as the number
-            ' of products.
+            ' row is written per product code.
             If .FncTanakan_Delete = False Then
                 FncTANAKAN_Sub_Set = False
                 Exit Function
             End If
-            ReDim .mintKAISYA(0 To c - 1)
-            ReDim .mintTENPO(0 To c - 1)
-            ReDim .mintTNMTNO(0 To c - 1)
+            ReDim .mintKAISYA(0 To intCnt - 1)
+            ReDim .mintTENPO(0 To intCnt - 1)
+            ReDim .mintTNMTNO(0 To intCnt - 1)
 
-            ReDim .mintTTENPO(0 To c - 1)
-            ReDim .mintTBUMON(0 To c - 1)
+            ReDim .mintTTENPO(0 To intCnt - 1)
+            ReDim .mintTBUMON(0 To intCnt - 1)
 
-            ReDim .mlngTJAN(0 To c - 1)
-            ReDim .mintTYOU(0 To c - 1)
-            ReDim .mintTANA(0 To c - 1)
+            ReDim .mlngTJAN(0 To intCnt - 1)
+            ReDim .mintTYOU(0 To intCnt - 1)
+            ReDim .mintTANA(0 To intCnt - 1)
 
 
-            i2 = -1
-            For i = 0 To c - 1
+            For i = 0 To intCnt - 1
                 Rows = gdtbSyohn.Rows(i)
-
-                i2 = i2 + 1
-                .mintKAISYA(i2) = gintIni会社
-                .mintTENPO(i2) = gintIni店舗
-                .mintTNMTNO(i2) = gintIni端末
-                .mintTTENPO(i2) = 0
-                .mintTBUMON(i2) = 0
-                .mlngTJAN(i2) = CLng(Rows("SYOHN"))
-                .mintTYOU(i2) = 1
-                .mintTANA(i2) = 0
+                .mintKAISYA(i) = gintIni会社
+                .mintTENPO(i) = gintIni店舗
+                .mintTNMTNO(i) = gintIni端末
+                .mintTTENPO(i) = 0
+                .mintTBUMON(i) = 0
+                .mlngTJAN(i) = CLng(Rows("SYOHN"))
+                .mintTYOU(i) = 1
+                .mintTANA(i) = 0
             Next
-            .gintMax = i2 + 1
+            .gintMax = intCnt
             If .FncTanakan_Insert配列 Then
             Else
                 FncTANAKAN_Sub_Set = False
@@ -1472,7 +1465,6 @@ Public Class mFrmH8414MT
     '-------------------------------------------------------------------------------
     Private Function FncZaiko_Data_Get_Main() As Boolean
         FncZaiko_Data_Get_Main = True
-        Dim i As Integer = 0
         If FncZaiko_Get_Go() Then
         Else
             Return False
@@ -1485,8 +1477,6 @@ Public Class mFrmH8414MT
     '-------------------------------------------------------------------------------
     Private Function FncZaiko_Get_Go() As Boolean
         FncZaiko_Get_Go = True
-
-        Dim intDate As Integer = CInt(Replace(txtDate.Text, "/", ""))
 
         Dim intI As Integer
         With gFrm集計明細
@@ -1799,7 +1789,7 @@ Public Class mFrmH8414MT
                     If IsDate(Format(Val(Replace(txtDateS.Text, "/", "")), "0000/00/00")) Then
                         .mclMCalender1.SelectionEnd = CDate(Format(Val(Replace(txtDateS.Text, "/", "")), "0000/00/00"))
                     Else
-                        .mclMCalender1.SelectionEnd = CDate(Format(Int(gintSTART_Date), "0000/00/00"))
+                        .mclMCalender1.SelectionEnd = CDate(Format(gintSTART_Date, "0000/00/00"))
                     End If
                     .Text = "年月日選択"
                 Case 2
@@ -1807,7 +1797,7 @@ Public Class mFrmH8414MT
                     If IsDate(Format(Val(Replace(txtDateE.Text, "/", "")), "0000/00/00")) Then
                         .mclMCalender1.SelectionEnd = CDate(Format(Val(Replace(txtDateE.Text, "/", "")), "0000/00/00"))
                     Else
-                        .mclMCalender1.SelectionEnd = CDate(Format(Int(gintSTART_Date), "0000/00/00"))
+                        .mclMCalender1.SelectionEnd = CDate(Format(gintSTART_Date, "0000/00/00"))
                     End If
 
                     .Text = "年月日選択"
@@ -1816,7 +1806,7 @@ Public Class mFrmH8414MT
                     If IsDate(Format(Val(Replace(txtDate.Text, "/", "")), "0000/00/00")) Then
                         .mclMCalender1.SelectionEnd = CDate(Format(Val(Replace(txtDate.Text, "/", "")), "0000/00/00"))
                     Else
-                        .mclMCalender1.SelectionEnd = CDate(Format(Int(gintSTART_Date), "0000/00/00"))
+                        .mclMCalender1.SelectionEnd = CDate(Format(gintSTART_Date, "0000/00/00"))
                     End If
 
                     .Text = "年月日選択"
@@ -1824,8 +1814,7 @@ Public Class mFrmH8414MT
 
             If Not txtBox Is Nothing Then
                 ' The calendar opens at the bottom-left corner of the box that called it.
-                Dim p As Point = txtBox.PointToScreen(New Point(0, txtBox.Height))
-                .Location = p
+                .Location = txtBox.PointToScreen(New Point(0, txtBox.Height))
             End If
 
             .ShowDialog()
