@@ -238,26 +238,26 @@ Public Class mFrmH8414MT
         'Ｆキー表示
         CntFP.mcntFP_Init()
         CntFP.mcntFPintF_FUNC(0) = True
-        CntFP.mcntFPintF_FUNC(1) = True
-        CntFP.mcntFPstrL_NAME(1) = "F1"
-        CntFP.mcntFPstrB_NAME(1) = "終了"
-        CntFP.mcntFPcolBColor(1) = Color.LightCoral
-        CntFP.mcntFPcolFColor(1) = Color.Black
-        CntFP.mcntFPintF_FUNC(3) = True
-        CntFP.mcntFPstrL_NAME(3) = "F3"
-        CntFP.mcntFPstrB_NAME(3) = "中止"
-        CntFP.mcntFPcolBColor(3) = Color.LightPink
-        CntFP.mcntFPcolFColor(3) = Color.Red
-        CntFP.mcntFPintF_FUNC(5) = False
-        CntFP.mcntFPstrL_NAME(5) = "F5"
-        CntFP.mcntFPstrB_NAME(5) = "プリント"
-        CntFP.mcntFPcolBColor(5) = gcolB表示
-        CntFP.mcntFPcolFColor(5) = gcolF表示
-        CntFP.mcntFPintF_FUNC(6) = False
-        CntFP.mcntFPstrL_NAME(6) = "F6"
-        CntFP.mcntFPstrB_NAME(6) = "プリント"
-        CntFP.mcntFPcolBColor(6) = gcolB即印字
-        CntFP.mcntFPcolFColor(6) = gcolF即印字
+        CntFP.mcntFPintF_FUNC(C_F終了) = True
+        CntFP.mcntFPstrL_NAME(C_F終了) = "F1"
+        CntFP.mcntFPstrB_NAME(C_F終了) = "終了"
+        CntFP.mcntFPcolBColor(C_F終了) = Color.LightCoral
+        CntFP.mcntFPcolFColor(C_F終了) = Color.Black
+        CntFP.mcntFPintF_FUNC(C_F中止) = True
+        CntFP.mcntFPstrL_NAME(C_F中止) = "F3"
+        CntFP.mcntFPstrB_NAME(C_F中止) = "中止"
+        CntFP.mcntFPcolBColor(C_F中止) = Color.LightPink
+        CntFP.mcntFPcolFColor(C_F中止) = Color.Red
+        CntFP.mcntFPintF_FUNC(C_F印刷) = False
+        CntFP.mcntFPstrL_NAME(C_F印刷) = "F5"
+        CntFP.mcntFPstrB_NAME(C_F印刷) = "プリント"
+        CntFP.mcntFPcolBColor(C_F印刷) = gcolB表示
+        CntFP.mcntFPcolFColor(C_F印刷) = gcolF表示
+        CntFP.mcntFPintF_FUNC(C_F即印刷) = False
+        CntFP.mcntFPstrL_NAME(C_F即印刷) = "F6"
+        CntFP.mcntFPstrB_NAME(C_F即印刷) = "プリント"
+        CntFP.mcntFPcolBColor(C_F即印刷) = gcolB即印字
+        CntFP.mcntFPcolFColor(C_F即印刷) = gcolF即印字
         CntFP.mcntFPintF_FUNC(7) = False
         CntFP.mcntFPstrL_NAME(7) = "F7"
         CntFP.mcntFPstrB_NAME(7) = "全削除"
@@ -286,17 +286,17 @@ Public Class mFrmH8414MT
         CntFP.mcntFPcolBColor(12) = Color.White
         CntFP.mcntFPcolFColor(12) = Color.Black
 
-        CntFP.mcntFPintF_FUNC(13) = False
-        CntFP.mcntFPstrL_NAME(13) = "F1 "
-        CntFP.mcntFPstrB_NAME(13) = "担当者"
-        CntFP.mcntFPcolBColor(13) = Color.LightGray
-        CntFP.mcntFPcolFColor(13) = Color.Black
+        CntFP.mcntFPintF_FUNC(C_F担当) = False
+        CntFP.mcntFPstrL_NAME(C_F担当) = "F1 "
+        CntFP.mcntFPstrB_NAME(C_F担当) = "担当者"
+        CntFP.mcntFPcolBColor(C_F担当) = Color.LightGray
+        CntFP.mcntFPcolFColor(C_F担当) = Color.Black
 
-        CntFP.mcntFPintF_FUNC(17) = False
-        CntFP.mcntFPstrL_NAME(17) = "F5 "
-        CntFP.mcntFPstrB_NAME(17) = "設定"
-        CntFP.mcntFPcolBColor(17) = Color.LightGray
-        CntFP.mcntFPcolFColor(17) = Color.Black
+        CntFP.mcntFPintF_FUNC(C_F設定) = False
+        CntFP.mcntFPstrL_NAME(C_F設定) = "F5 "
+        CntFP.mcntFPstrB_NAME(C_F設定) = "設定"
+        CntFP.mcntFPcolBColor(C_F設定) = Color.LightGray
+        CntFP.mcntFPcolFColor(C_F設定) = Color.Black
 
         CntFP.cntsubFP_Disp(1)
 
@@ -329,9 +329,9 @@ Public Class mFrmH8414MT
 
     Private Sub CntFP_cntFkey_Down(e As Integer) Handles CntFP.cntFkey_Down
         Select Case e
-            Case 1
+            Case C_F終了
                 Me.Close()
-            Case 3
+            Case C_F中止
                 Sub初期設定()
             Case 8
                 BaiinStart()
@@ -1233,7 +1233,7 @@ Public Class mFrmH8414MT
         With gFrm集計明細
             .subPara_new()
             .gintDataTableNo = 1
-            .gintBaraType = 1
+            .gintBaraType = C_バラ
             .gblnFrmDisp = True
             .gblnTanaJanFlag = True
 
@@ -1313,7 +1313,7 @@ Public Class mFrmH8414MT
         With gFrm集計明細
             .subPara_new()
             .gintDataTableNo = 1
-            .gintBaraType = 1
+            .gintBaraType = C_バラ
             .gblnFrmDisp = True
             .gblnTanaJanFlag = True
 
@@ -1482,7 +1482,7 @@ Public Class mFrmH8414MT
         With gFrm集計明細
             .subPara_new()
             .gintDataTableNo = 1
-            .gintBaraType = 1
+            .gintBaraType = C_バラ
             .gblnFrmDisp = True
             .gblnTanaJanFlag = True
 
