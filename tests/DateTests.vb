@@ -1,4 +1,4 @@
-''' <summary>Job 5: the calendar of the three date boxes, and the copy into the first-week box.</summary>
+''' <summary>The calendar of the three date boxes, and the copy into the first-week box.</summary>
 Public Class DateTests
     Inherits FormTest
 

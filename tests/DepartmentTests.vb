@@ -1,4 +1,4 @@
-''' <summary>Job 4: the department choice, its label, the report's filter, and the ticks kept by F3 and cancel.</summary>
+''' <summary>The department choice, its label, the report's filter, and the ticks kept by F3 and cancel.</summary>
 Public Class DepartmentTests
     Inherits FormTest
 

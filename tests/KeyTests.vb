@@ -1,4 +1,4 @@
-''' <summary>Jobs 7, 8 and 12: F3 中止, F1 終了, and the keys from the keyboard and by a click.</summary>
+''' <summary>F3 中止, F1 終了, and the keys from the keyboard and by a click.</summary>
 Public Class KeyTests
     Inherits FormTest
 

@@ -1,4 +1,4 @@
-''' <summary>Jobs 2 and 3: the maker's name on leaving the code box, and the maker search.</summary>
+''' <summary>The maker's name on leaving the code box, and the maker search.</summary>
 Public Class MakerTests
     Inherits FormTest
 

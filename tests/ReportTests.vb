@@ -1,4 +1,4 @@
-''' <summary>Job 6: F11 抽出, the ten-week report, and the rules it rests on.</summary>
+''' <summary>F11 抽出, the ten-week report, and the rules it rests on.</summary>
 Public Class ReportTests
     Inherits FormTest
 

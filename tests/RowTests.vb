@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports System.Runtime.InteropServices
 
-''' <summary>Jobs 9, 10 and 11: a report row's image, its detail form, and F8 売価変更.</summary>
+''' <summary>A report row's image, its detail form, and F8 売価変更.</summary>
 Public Class RowTests
     Inherits FormTest
 

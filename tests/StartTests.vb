@@ -1,4 +1,4 @@
-''' <summary>Job 1: the start, its start values and its start-up errors; supplier mode (SNAME 999/330).</summary>
+''' <summary>The start, its start values and its start-up errors; supplier mode (SNAME 999/330).</summary>
 Public Class StartTests
     Inherits FormTest
 
