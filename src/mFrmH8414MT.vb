@@ -441,7 +441,7 @@ Public Class mFrmH8414MT
             .Fnc日付範囲取得()
             .Fnc年月範囲取得()
             ' Format "0000/00/00" puts slashes after the 4th and 6th digit of an eight-digit
-            ' yyyyMMdd integer. The code reverses this by stripping the slashes before CInt.
+            ' yyyyMMdd integer. The code reverses this by stripping the slashes before Val.
             txtDateS.Text = Format(.mintStart月日付, "0000/00/00")   'yyyy/MM/dd
             txtDateE.Text = Format(.mintEnd月日付, "0000/00/00")     'yyyy/MM/dd
             txtDate.Text = Format(.mintStart月日付, "0000/00/00")    'yyyy/MM/dd
